@@ -1,0 +1,763 @@
+using System;
+using System.IO;
+using System.Text;
+using System.Windows.Forms;
+
+public sealed class MainForm : System.Windows.Forms.Form
+{
+    #region "Переменные состояния"
+
+    private System.ComponentModel.IContainer components;
+    private System.Windows.Forms.MenuStrip menu1;
+    private System.Windows.Forms.ToolStripMenuItem pkt1;
+    private System.Windows.Forms.ToolStripMenuItem pkt1_sub1;
+    private System.Windows.Forms.ToolStripMenuItem pkt2;
+    private System.Windows.Forms.ToolStripMenuItem pkt2_sub3;
+    private System.Windows.Forms.ToolStripMenuItem pkt2_sub2;
+    private System.Windows.Forms.ToolStripMenuItem pkt2_sub1;
+    private System.Windows.Forms.GroupBox encGroupBox;
+    private System.Windows.Forms.RichTextBox encRichTextBox;
+    private System.Windows.Forms.Button encButton;
+    private System.Windows.Forms.GroupBox decGroupBox;
+    private System.Windows.Forms.RichTextBox decRichTextBox;
+    private System.Windows.Forms.Button decButton;
+    private System.Windows.Forms.GroupBox setupGroupBox;
+    private System.Windows.Forms.ComboBox encSourceComboBox;
+    private System.Windows.Forms.ComboBox encTypeComboBox;
+    private System.Windows.Forms.ComboBox eccStypeComboBox;
+    private System.Windows.Forms.Button encActionButton;
+    private System.Windows.Forms.Label select1Label;
+    private System.Windows.Forms.Label select2Label;
+    private System.Windows.Forms.Label select4Label;
+    private System.Windows.Forms.GroupBox encSetupGroupBox;
+    private System.Windows.Forms.ComboBox encAbcTypesComboBox;
+    private System.Windows.Forms.ComboBox encModeComboBox;
+    private System.Windows.Forms.ComboBox encOutTypesComboBox;
+    private System.Windows.Forms.Button encActionButton2;
+    private System.Windows.Forms.Label select11Label;
+    private System.Windows.Forms.Label select21Label;
+    private System.Windows.Forms.Label select41Label;
+    private ReversibleTextCodec reversibleCodec = new ReversibleTextCodec();
+    private AltTextCodec altCodec = new AltTextCodec();
+
+    #endregion
+
+    public MainForm()
+    {
+        InitializeComponent();
+    }
+
+    private byte[] ReadFileBytes()
+    {
+        FileStream stream;
+        string fileName = FileDialogs.OpenFile(StringLookup.Get(-1881082003), string.Empty, string.Empty, string.Empty);
+        this.Update();
+        if (fileName == string.Empty)
+        {
+            return null;
+        }
+        try
+        {
+            stream = new FileStream(fileName, FileMode.Open, FileAccess.Read);
+        }
+        catch
+        {
+            string message = StringLookup.Get(-1881081992);
+            MessageBox.Show(message, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+            return null;
+        }
+        BinaryReader reader = new BinaryReader(stream);
+        byte[] buffer = new byte[(int)stream.Length];
+        reader.Read(buffer, 0, (int)stream.Length);
+        stream.Close();
+        reader.Close();
+        GC.Collect();
+        return buffer;
+    }
+
+    private bool WriteFileBytes(byte[] data)
+    {
+        if (data == null)
+        {
+            return false;
+        }
+        FileStream stream;
+        BinaryWriter writer;
+        string fileName = FileDialogs.SaveFile(StringLookup.Get(-1881082079), string.Empty, string.Empty, string.Empty);
+        this.Update();
+        if (fileName == string.Empty)
+        {
+            return false;
+        }
+        try
+        {
+            if (File.Exists(fileName))
+            {
+                stream = new FileStream(fileName, FileMode.Create, FileAccess.Write);
+            }
+            else
+            {
+                stream = new FileStream(fileName, FileMode.CreateNew, FileAccess.Write);
+            }
+        }
+        catch
+        {
+            string message = StringLookup.Get(-1881082068);
+            MessageBox.Show(message, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+            return false;
+        }
+        writer = new BinaryWriter(stream);
+        try
+        {
+            if (data != null)
+            {
+                writer.Write(data);
+            }
+        }
+        catch
+        {
+        }
+        finally
+        {
+            stream.Close();
+            writer.Close();
+            GC.Collect();
+        }
+        return true;
+    }
+
+    private void LoadConfig(object sender, EventArgs e)
+    {
+        FormSettingsStore formSettings = new FormSettingsStore();
+        IniFile ini = new IniFile();
+        formSettings.Restore(this);
+        try
+        {
+            encSourceComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082085), StringLookup.Get(-1881083801)));
+            encTypeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082647), StringLookup.Get(-1881083801)));
+            eccStypeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082633), StringLookup.Get(-1881083793)));
+            encAbcTypesComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082683), StringLookup.Get(-1881083801)));
+            encModeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082669), StringLookup.Get(-1881083793)));
+            encOutTypesComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082719), StringLookup.Get(-1881083801)));
+        }
+        catch
+        {
+        }
+    }
+
+    private void SaveConfig(object sender, FormClosingEventArgs e)
+    {
+        FormSettingsStore formSettings = new FormSettingsStore();
+        IniFile ini = new IniFile();
+        formSettings.Save(this);
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082085), encSourceComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082647), encTypeComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082633), eccStypeComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082683), encAbcTypesComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082669), encModeComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082719), encOutTypesComboBox.SelectedIndex.ToString());
+    }
+
+    private void CloseApp(object sender, EventArgs e)
+    {
+        Close();
+    }
+
+    private void ReadMeFile(object sender, EventArgs e)
+    {
+        string fileName = Application.StartupPath + StringLookup.Get(-1881082705);
+        if (File.Exists(fileName))
+        {
+            System.Diagnostics.Process.Start(fileName);
+            return;
+        }
+        string message = StringLookup.Get(-1881082751);
+        MessageBox.Show(message, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+    }
+
+    private void BlibForFile(object sender, EventArgs e)
+    {
+        try
+        {
+            System.Diagnostics.Process.Start(StringLookup.Get(-1881083246));
+        }
+        catch
+        {
+        }
+    }
+
+    private void CodersInfo(object sender, EventArgs e)
+    {
+        string message = string.Empty;
+        message = message + StringLookup.Get(-1881082760) + HelpStrings.ProductVersion;
+        message += StringLookup.Get(-1881083108);
+        message = message + StringLookup.Get(-1881082803) + HelpStrings.ProductDate;
+        message += StringLookup.Get(-1881083108);
+        message += StringLookup.Get(-1881083108);
+        message += StringLookup.Get(-1881082846);
+        message += StringLookup.Get(-1881083108);
+        message += StringLookup.Get(-1881082853);
+        message += StringLookup.Get(-1881083108);
+        message += HelpStrings.Footer;
+        HelpDialog dialog = new HelpDialog();
+        dialog.Configure(HelpStrings.Caption);
+        dialog.Configure(HelpIconKind.Information);
+        dialog.SetMessage(message);
+        dialog.SetLink(StringLookup.Get(-1881083246));
+        dialog.ShowDialog(this);
+    }
+
+    private void EncBase64Function(object sender, EventArgs e)
+    {
+        string text = string.Empty;
+        string result = string.Empty;
+        byte[] data = null;
+        Cursor.Current = Cursors.WaitCursor;
+        switch (encTypeComboBox.SelectedIndex)
+        {
+            case 0:
+                text = encRichTextBox.Text;
+                break;
+            case 1:
+                text = decRichTextBox.Text;
+                break;
+            case 2:
+                data = ReadFileBytes();
+                if (data == null)
+                {
+                    Cursor.Current = Cursors.Default;
+                    return;
+                }
+                break;
+        }
+        if (data == null)
+        {
+            switch (encSourceComboBox.SelectedIndex)
+            {
+                case 0:
+                    byte[] textBytes = Encoding.Default.GetBytes(text);
+                    result = Convert.ToBase64String(textBytes);
+                    break;
+                case 1:
+                    result = reversibleCodec.Encode(text, Encoding.Default);
+                    break;
+                case 2:
+                    result = altCodec.Encode(text, Encoding.Default);
+                    break;
+            }
+        }
+        else
+        {
+            switch (encSourceComboBox.SelectedIndex)
+            {
+                case 0:
+                    result = Convert.ToBase64String(data);
+                    break;
+                case 1:
+                    result = reversibleCodec.Encode(data);
+                    break;
+                case 2:
+                    result = altCodec.Encode(data);
+                    break;
+            }
+        }
+        switch (eccStypeComboBox.SelectedIndex)
+        {
+            case 0:
+                encRichTextBox.Text = result;
+                break;
+            case 1:
+                decRichTextBox.Text = result;
+                break;
+            case 2:
+                byte[] resultBytes = Encoding.Default.GetBytes(result);
+                WriteFileBytes(resultBytes);
+                break;
+        }
+        Cursor.Current = Cursors.Default;
+    }
+
+    private void DecBase64Function(object sender, EventArgs e)
+    {
+        string text = string.Empty;
+        byte[] data = null;
+        byte[] result = null;
+        Cursor.Current = Cursors.WaitCursor;
+        switch (encModeComboBox.SelectedIndex)
+        {
+            case 0:
+                text = encRichTextBox.Text;
+                break;
+            case 1:
+                text = decRichTextBox.Text;
+                break;
+            case 2:
+                data = ReadFileBytes();
+                if (data == null)
+                {
+                    Cursor.Current = Cursors.Default;
+                    return;
+                }
+                break;
+        }
+        try
+        {
+            bool invalid = false;
+            if (data == null)
+            {
+                switch (encAbcTypesComboBox.SelectedIndex)
+                {
+                    case 0:
+                        result = Convert.FromBase64String(text);
+                        break;
+                    case 1:
+                        result = reversibleCodec.Decode(text, out invalid);
+                        break;
+                    case 2:
+                        result = altCodec.Decode(text, out invalid);
+                        break;
+                }
+            }
+            else
+            {
+                string fileText = Encoding.Default.GetString(data);
+                switch (encAbcTypesComboBox.SelectedIndex)
+                {
+                    case 0:
+                        result = Convert.FromBase64String(fileText);
+                        break;
+                    case 1:
+                        result = reversibleCodec.Decode(fileText, out invalid);
+                        break;
+                    case 2:
+                        result = altCodec.Decode(fileText, out invalid);
+                        break;
+                }
+            }
+            if (invalid)
+            {
+                string warning = StringLookup.Get(-1881082414);
+                MessageBox.Show(warning, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+            }
+        }
+        catch
+        {
+            result = new byte[0];
+            string error = StringLookup.Get(-1881082507);
+            MessageBox.Show(error, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+        }
+        switch (encOutTypesComboBox.SelectedIndex)
+        {
+            case 0:
+                encRichTextBox.Text = Encoding.Default.GetString(result);
+                break;
+            case 1:
+                decRichTextBox.Text = Encoding.Default.GetString(result);
+                break;
+            case 2:
+                WriteFileBytes(result);
+                break;
+        }
+        Cursor.Current = Cursors.Default;
+    }
+
+    private void ClearEncAreaFunc(object sender, EventArgs e)
+    {
+        encRichTextBox.Clear();
+    }
+
+    private void ClearDecAreaFunc(object sender, EventArgs e)
+    {
+        decRichTextBox.Clear();
+    }
+
+    /// <summary>
+    /// Освободить все используемые ресурсы.
+    /// </summary>
+    /// <param name="disposing">истинно, если управляемый ресурс должен быть удален; иначе ложно.</param>
+    protected override void Dispose(bool disposing)
+    {
+        if (disposing && (components != null))
+        {
+            components.Dispose();
+        }
+        base.Dispose(disposing);
+    }
+
+    #region "Код, автоматически созданный конструктором форм Windows"
+
+    /// <summary>
+    /// Обязательный метод для поддержки конструктора - не изменяйте
+    /// содержимое данного метода при помощи редактора кода.
+    /// </summary>
+    private void InitializeComponent()
+    {
+        System.ComponentModel.ComponentResourceManager resources = new System.ComponentModel.ComponentResourceManager(typeof(MainForm));
+        this.menu1 = new System.Windows.Forms.MenuStrip();
+        this.pkt1 = new System.Windows.Forms.ToolStripMenuItem();
+        this.pkt1_sub1 = new System.Windows.Forms.ToolStripMenuItem();
+        this.pkt2 = new System.Windows.Forms.ToolStripMenuItem();
+        this.pkt2_sub1 = new System.Windows.Forms.ToolStripMenuItem();
+        this.pkt2_sub2 = new System.Windows.Forms.ToolStripMenuItem();
+        this.pkt2_sub3 = new System.Windows.Forms.ToolStripMenuItem();
+        this.encGroupBox = new System.Windows.Forms.GroupBox();
+        this.encRichTextBox = new System.Windows.Forms.RichTextBox();
+        this.encButton = new System.Windows.Forms.Button();
+        this.decGroupBox = new System.Windows.Forms.GroupBox();
+        this.decRichTextBox = new System.Windows.Forms.RichTextBox();
+        this.decButton = new System.Windows.Forms.Button();
+        this.setupGroupBox = new System.Windows.Forms.GroupBox();
+        this.encSourceComboBox = new System.Windows.Forms.ComboBox();
+        this.encTypeComboBox = new System.Windows.Forms.ComboBox();
+        this.eccStypeComboBox = new System.Windows.Forms.ComboBox();
+        this.encActionButton = new System.Windows.Forms.Button();
+        this.select1Label = new System.Windows.Forms.Label();
+        this.select2Label = new System.Windows.Forms.Label();
+        this.select4Label = new System.Windows.Forms.Label();
+        this.encSetupGroupBox = new System.Windows.Forms.GroupBox();
+        this.encAbcTypesComboBox = new System.Windows.Forms.ComboBox();
+        this.encModeComboBox = new System.Windows.Forms.ComboBox();
+        this.encOutTypesComboBox = new System.Windows.Forms.ComboBox();
+        this.encActionButton2 = new System.Windows.Forms.Button();
+        this.select11Label = new System.Windows.Forms.Label();
+        this.select21Label = new System.Windows.Forms.Label();
+        this.select41Label = new System.Windows.Forms.Label();
+        this.menu1.SuspendLayout();
+        this.encGroupBox.SuspendLayout();
+        this.decGroupBox.SuspendLayout();
+        this.setupGroupBox.SuspendLayout();
+        this.encSetupGroupBox.SuspendLayout();
+        this.SuspendLayout();
+        // 
+        // menu1
+        // 
+        this.menu1.Items.AddRange(new System.Windows.Forms.ToolStripItem[] {
+        this.pkt1,
+        this.pkt2});
+        this.menu1.Location = new System.Drawing.Point(0, 0);
+        this.menu1.Name = "menu1";
+        this.menu1.Size = new System.Drawing.Size(744, 26);
+        this.menu1.TabIndex = 0;
+        this.menu1.Text = "menu1";
+        // 
+        // pkt1
+        // 
+        this.pkt1.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
+        this.pkt1_sub1});
+        this.pkt1.Name = "pkt1";
+        this.pkt1.Size = new System.Drawing.Size(85, 22);
+        this.pkt1.Text = "Файл";
+        // 
+        // pkt1_sub1
+        // 
+        this.pkt1_sub1.Name = "pkt1_sub1";
+        this.pkt1_sub1.Size = new System.Drawing.Size(118, 22);
+        this.pkt1_sub1.Text = "Выход";
+        this.pkt1_sub1.Click += new System.EventHandler(this.CloseApp);
+        // 
+        // pkt2
+        // 
+        this.pkt2.DropDownItems.AddRange(new System.Windows.Forms.ToolStripItem[] {
+        this.pkt2_sub1,
+        this.pkt2_sub2,
+        this.pkt2_sub3});
+        this.pkt2.Name = "pkt2";
+        this.pkt2.Size = new System.Drawing.Size(75, 22);
+        this.pkt2.Text = "Сервис";
+        // 
+        // pkt2_sub1
+        // 
+        this.pkt2_sub1.Name = "pkt2_sub1";
+        this.pkt2_sub1.Size = new System.Drawing.Size(178, 22);
+        this.pkt2_sub1.Text = "Инструкция";
+        this.pkt2_sub1.Click += new System.EventHandler(this.ReadMeFile);
+        // 
+        // pkt2_sub2
+        // 
+        this.pkt2_sub2.Name = "pkt2_sub2";
+        this.pkt2_sub2.Size = new System.Drawing.Size(178, 22);
+        this.pkt2_sub2.Text = "библиотека";
+        this.pkt2_sub2.Click += new System.EventHandler(this.BlibForFile);
+        // 
+        // pkt2_sub3
+        // 
+        this.pkt2_sub3.Name = "pkt2_sub3";
+        this.pkt2_sub3.Size = new System.Drawing.Size(178, 22);
+        this.pkt2_sub3.Text = "О авторах";
+        this.pkt2_sub3.Click += new System.EventHandler(this.CodersInfo);
+        // 
+        // encGroupBox
+        // 
+        this.encGroupBox.Controls.Add(this.encRichTextBox);
+        this.encGroupBox.Controls.Add(this.encButton);
+        this.encGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.encGroupBox.Location = new System.Drawing.Point(230, 35);
+        this.encGroupBox.Name = "encGroupBox";
+        this.encGroupBox.Size = new System.Drawing.Size(500, 235);
+        this.encGroupBox.TabIndex = 2;
+        this.encGroupBox.TabStop = false;
+        this.encGroupBox.Text = "Буфера";
+        // 
+        // encRichTextBox
+        // 
+        this.encRichTextBox.AcceptsTab = true;
+        this.encRichTextBox.DetectUrls = false;
+        this.encRichTextBox.Location = new System.Drawing.Point(15, 25);
+        this.encRichTextBox.Name = "encRichTextBox";
+        this.encRichTextBox.Size = new System.Drawing.Size(470, 165);
+        this.encRichTextBox.TabIndex = 0;
+        this.encRichTextBox.Text = "";
+        // 
+        // encButton
+        // 
+        this.encButton.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.encButton.Location = new System.Drawing.Point(405, 200);
+        this.encButton.Name = "encButton";
+        this.encButton.Size = new System.Drawing.Size(80, 21);
+        this.encButton.TabIndex = 1;
+        this.encButton.Text = "Очистить";
+        this.encButton.Click += new System.EventHandler(this.ClearEncAreaFunc);
+        // 
+        // decGroupBox
+        // 
+        this.decGroupBox.Controls.Add(this.decRichTextBox);
+        this.decGroupBox.Controls.Add(this.decButton);
+        this.decGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.decGroupBox.Location = new System.Drawing.Point(230, 289);
+        this.decGroupBox.Name = "decGroupBox";
+        this.decGroupBox.Size = new System.Drawing.Size(500, 235);
+        this.decGroupBox.TabIndex = 4;
+        this.decGroupBox.TabStop = false;
+        this.decGroupBox.Text = "Окна";
+        // 
+        // decRichTextBox
+        // 
+        this.decRichTextBox.AcceptsTab = true;
+        this.decRichTextBox.DetectUrls = false;
+        this.decRichTextBox.Location = new System.Drawing.Point(15, 25);
+        this.decRichTextBox.Name = "decRichTextBox";
+        this.decRichTextBox.Size = new System.Drawing.Size(470, 165);
+        this.decRichTextBox.TabIndex = 0;
+        this.decRichTextBox.Text = "";
+        // 
+        // decButton
+        // 
+        this.decButton.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.decButton.Location = new System.Drawing.Point(405, 200);
+        this.decButton.Name = "decButton";
+        this.decButton.Size = new System.Drawing.Size(80, 21);
+        this.decButton.TabIndex = 1;
+        this.decButton.Text = "Очистить";
+        this.decButton.Click += new System.EventHandler(this.ClearDecAreaFunc);
+        // 
+        // setupGroupBox
+        // 
+        this.setupGroupBox.Controls.Add(this.encSourceComboBox);
+        this.setupGroupBox.Controls.Add(this.encTypeComboBox);
+        this.setupGroupBox.Controls.Add(this.eccStypeComboBox);
+        this.setupGroupBox.Controls.Add(this.encActionButton);
+        this.setupGroupBox.Controls.Add(this.select1Label);
+        this.setupGroupBox.Controls.Add(this.select2Label);
+        this.setupGroupBox.Controls.Add(this.select4Label);
+        this.setupGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.setupGroupBox.Location = new System.Drawing.Point(15, 35);
+        this.setupGroupBox.Name = "setupGroupBox";
+        this.setupGroupBox.Size = new System.Drawing.Size(200, 235);
+        this.setupGroupBox.TabIndex = 1;
+        this.setupGroupBox.TabStop = false;
+        this.setupGroupBox.Text = "Шифровать";
+        // 
+        // encSourceComboBox
+        // 
+        this.encSourceComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encSourceComboBox.Items.AddRange(new object[] {
+        "буфера",
+        "вкладки",
+        "файла"});
+        this.encSourceComboBox.Location = new System.Drawing.Point(65, 25);
+        this.encSourceComboBox.Name = "encSourceComboBox";
+        this.encSourceComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encSourceComboBox.TabIndex = 1;
+        // 
+        // encTypeComboBox
+        // 
+        this.encTypeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encTypeComboBox.Items.AddRange(new object[] {
+        "Буфера",
+        "Окна",
+        "Файла"});
+        this.encTypeComboBox.Location = new System.Drawing.Point(65, 52);
+        this.encTypeComboBox.Name = "encTypeComboBox";
+        this.encTypeComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encTypeComboBox.TabIndex = 3;
+        // 
+        // eccStypeComboBox
+        // 
+        this.eccStypeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.eccStypeComboBox.Items.AddRange(new object[] {
+        "Буфера",
+        "Окна",
+        "Файла"});
+        this.eccStypeComboBox.Location = new System.Drawing.Point(65, 79);
+        this.eccStypeComboBox.Name = "eccStypeComboBox";
+        this.eccStypeComboBox.Size = new System.Drawing.Size(120, 20);
+        this.eccStypeComboBox.TabIndex = 5;
+        // 
+        // encActionButton
+        // 
+        this.encActionButton.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.encActionButton.Location = new System.Drawing.Point(15, 140);
+        this.encActionButton.Name = "encActionButton";
+        this.encActionButton.Size = new System.Drawing.Size(170, 50);
+        this.encActionButton.TabIndex = 6;
+        this.encActionButton.Text = "Шифровать";
+        this.encActionButton.Click += new System.EventHandler(this.EncBase64Function);
+        // 
+        // select1Label
+        // 
+        this.select1Label.Location = new System.Drawing.Point(15, 25);
+        this.select1Label.Name = "select1Label";
+        this.select1Label.Size = new System.Drawing.Size(50, 20);
+        this.select1Label.TabIndex = 0;
+        this.select1Label.Text = "Источник";
+        this.select1Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // select2Label
+        // 
+        this.select2Label.Location = new System.Drawing.Point(15, 52);
+        this.select2Label.Name = "select2Label";
+        this.select2Label.Size = new System.Drawing.Size(50, 20);
+        this.select2Label.TabIndex = 2;
+        this.select2Label.Text = "Вывод";
+        this.select2Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // select4Label
+        // 
+        this.select4Label.Location = new System.Drawing.Point(15, 79);
+        this.select4Label.Name = "select4Label";
+        this.select4Label.Size = new System.Drawing.Size(50, 20);
+        this.select4Label.TabIndex = 4;
+        this.select4Label.Text = "Целевое";
+        this.select4Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // encSetupGroupBox
+        // 
+        this.encSetupGroupBox.Controls.Add(this.encAbcTypesComboBox);
+        this.encSetupGroupBox.Controls.Add(this.encModeComboBox);
+        this.encSetupGroupBox.Controls.Add(this.encOutTypesComboBox);
+        this.encSetupGroupBox.Controls.Add(this.encActionButton2);
+        this.encSetupGroupBox.Controls.Add(this.select11Label);
+        this.encSetupGroupBox.Controls.Add(this.select21Label);
+        this.encSetupGroupBox.Controls.Add(this.select41Label);
+        this.encSetupGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.encSetupGroupBox.Location = new System.Drawing.Point(15, 289);
+        this.encSetupGroupBox.Name = "encSetupGroupBox";
+        this.encSetupGroupBox.Size = new System.Drawing.Size(200, 235);
+        this.encSetupGroupBox.TabIndex = 3;
+        this.encSetupGroupBox.TabStop = false;
+        this.encSetupGroupBox.Text = "Дешифровать";
+        // 
+        // encAbcTypesComboBox
+        // 
+        this.encAbcTypesComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encAbcTypesComboBox.Items.AddRange(new object[] {
+        "буфера",
+        "вкладки",
+        "файла"});
+        this.encAbcTypesComboBox.Location = new System.Drawing.Point(65, 25);
+        this.encAbcTypesComboBox.Name = "encAbcTypesComboBox";
+        this.encAbcTypesComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encAbcTypesComboBox.TabIndex = 1;
+        // 
+        // encModeComboBox
+        // 
+        this.encModeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encModeComboBox.Items.AddRange(new object[] {
+        "Буфера",
+        "Окна",
+        "Файла"});
+        this.encModeComboBox.Location = new System.Drawing.Point(65, 52);
+        this.encModeComboBox.Name = "encModeComboBox";
+        this.encModeComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encModeComboBox.TabIndex = 3;
+        // 
+        // encOutTypesComboBox
+        // 
+        this.encOutTypesComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encOutTypesComboBox.Items.AddRange(new object[] {
+        "Буфера",
+        "Окна",
+        "Файла"});
+        this.encOutTypesComboBox.Location = new System.Drawing.Point(65, 79);
+        this.encOutTypesComboBox.Name = "encOutTypesComboBox";
+        this.encOutTypesComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encOutTypesComboBox.TabIndex = 5;
+        // 
+        // encActionButton2
+        // 
+        this.encActionButton2.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.encActionButton2.Location = new System.Drawing.Point(15, 140);
+        this.encActionButton2.Name = "encActionButton2";
+        this.encActionButton2.Size = new System.Drawing.Size(170, 50);
+        this.encActionButton2.TabIndex = 6;
+        this.encActionButton2.Text = "Дешифровать";
+        this.encActionButton2.Click += new System.EventHandler(this.DecBase64Function);
+        // 
+        // select11Label
+        // 
+        this.select11Label.Location = new System.Drawing.Point(15, 25);
+        this.select11Label.Name = "select11Label";
+        this.select11Label.Size = new System.Drawing.Size(50, 20);
+        this.select11Label.TabIndex = 0;
+        this.select11Label.Text = "Источник";
+        this.select11Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // select21Label
+        // 
+        this.select21Label.Location = new System.Drawing.Point(15, 52);
+        this.select21Label.Name = "select21Label";
+        this.select21Label.Size = new System.Drawing.Size(50, 20);
+        this.select21Label.TabIndex = 2;
+        this.select21Label.Text = "Вывод";
+        this.select21Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // select41Label
+        // 
+        this.select41Label.Location = new System.Drawing.Point(15, 79);
+        this.select41Label.Name = "select41Label";
+        this.select41Label.Size = new System.Drawing.Size(50, 20);
+        this.select41Label.TabIndex = 4;
+        this.select41Label.Text = "Целевое";
+        this.select41Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
+        // 
+        // MainForm
+        // 
+        this.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None;
+        this.ClientSize = new System.Drawing.Size(744, 538);
+        this.Controls.Add(this.decGroupBox);
+        this.Controls.Add(this.encGroupBox);
+        this.Controls.Add(this.setupGroupBox);
+        this.Controls.Add(this.encSetupGroupBox);
+        this.Controls.Add(this.menu1);
+        this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle;
+        this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
+        this.MainMenuStrip = this.menu1;
+        this.MaximizeBox = false;
+        this.Name = "DsaEncDec_SE_CS";
+        this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
+        this.Text = "dsa 2.2.0.17006";
+        this.FormClosing += new System.Windows.Forms.FormClosingEventHandler(this.SaveConfig);
+        this.Load += new System.EventHandler(this.LoadConfig);
+        this.menu1.ResumeLayout(false);
+        this.menu1.PerformLayout();
+        this.encGroupBox.ResumeLayout(false);
+        this.decGroupBox.ResumeLayout(false);
+        this.setupGroupBox.ResumeLayout(false);
+        this.encSetupGroupBox.ResumeLayout(false);
+        this.ResumeLayout(false);
+        this.PerformLayout();
+
+    }
+
+    #endregion
+}
