@@ -37,8 +37,8 @@ public sealed class MainForm : System.Windows.Forms.Form
     private System.Windows.Forms.Label select11Label;
     private System.Windows.Forms.Label select21Label;
     private System.Windows.Forms.Label select41Label;
-    private ReversibleTextCodec reversibleCodec = new ReversibleTextCodec();
-    private AltTextCodec altCodec = new AltTextCodec();
+    private SubstitutionCodec reversibleCodec = new SubstitutionCodec();
+    private QuotedPrintableCodec altCodec = new QuotedPrintableCodec();
 
     #endregion
 
@@ -50,7 +50,7 @@ public sealed class MainForm : System.Windows.Forms.Form
     private byte[] ReadFileBytes()
     {
         FileStream stream;
-        string fileName = FileDialogs.OpenFile(StringLookup.Get(-1881082003), string.Empty, string.Empty, string.Empty);
+        string fileName = FileDialogHelper.ShowOpenFileDialog(StringLookup.Get(-1881082003), string.Empty, string.Empty, string.Empty);
         this.Update();
         if (fileName == string.Empty)
         {
@@ -83,7 +83,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         }
         FileStream stream;
         BinaryWriter writer;
-        string fileName = FileDialogs.SaveFile(StringLookup.Get(-1881082079), string.Empty, string.Empty, string.Empty);
+        string fileName = FileDialogHelper.ShowSaveFileDialog(StringLookup.Get(-1881082079), string.Empty, string.Empty, string.Empty);
         this.Update();
         if (fileName == string.Empty)
         {
@@ -128,9 +128,9 @@ public sealed class MainForm : System.Windows.Forms.Form
 
     private void LoadConfig(object sender, EventArgs e)
     {
-        FormSettingsStore formSettings = new FormSettingsStore();
+        FormLayoutStore formSettings = new FormLayoutStore();
         IniFile ini = new IniFile();
-        formSettings.Restore(this);
+        formSettings.RestoreLocation(this);
         try
         {
             encSourceComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082085), StringLookup.Get(-1881083801)));
@@ -147,9 +147,9 @@ public sealed class MainForm : System.Windows.Forms.Form
 
     private void SaveConfig(object sender, FormClosingEventArgs e)
     {
-        FormSettingsStore formSettings = new FormSettingsStore();
+        FormLayoutStore formSettings = new FormLayoutStore();
         IniFile ini = new IniFile();
-        formSettings.Save(this);
+        formSettings.SaveLocation(this);
         ini.WriteSetting(this.Name, StringLookup.Get(-1881082085), encSourceComboBox.SelectedIndex.ToString());
         ini.WriteSetting(this.Name, StringLookup.Get(-1881082647), encTypeComboBox.SelectedIndex.ToString());
         ini.WriteSetting(this.Name, StringLookup.Get(-1881082633), eccStypeComboBox.SelectedIndex.ToString());
@@ -189,19 +189,19 @@ public sealed class MainForm : System.Windows.Forms.Form
     private void CodersInfo(object sender, EventArgs e)
     {
         string message = string.Empty;
-        message = message + StringLookup.Get(-1881082760) + HelpStrings.ProductVersion;
+        message = message + StringLookup.Get(-1881082760) + AppInfo.VersionText;
         message += StringLookup.Get(-1881083108);
-        message = message + StringLookup.Get(-1881082803) + HelpStrings.ProductDate;
+        message = message + StringLookup.Get(-1881082803) + AppInfo.ReleaseText;
         message += StringLookup.Get(-1881083108);
         message += StringLookup.Get(-1881083108);
         message += StringLookup.Get(-1881082846);
         message += StringLookup.Get(-1881083108);
         message += StringLookup.Get(-1881082853);
         message += StringLookup.Get(-1881083108);
-        message += HelpStrings.Footer;
-        HelpDialog dialog = new HelpDialog();
-        dialog.Configure(HelpStrings.Caption);
-        dialog.Configure(HelpIconKind.Information);
+        message += AppInfo.FooterText;
+        AboutDialog dialog = new AboutDialog();
+        dialog.SetTitle(AppInfo.ProductTitle);
+        dialog.SetIcon(DialogIconKind.Information);
         dialog.SetMessage(message);
         dialog.SetLink(StringLookup.Get(-1881083246));
         dialog.ShowDialog(this);
@@ -239,10 +239,10 @@ public sealed class MainForm : System.Windows.Forms.Form
                     result = Convert.ToBase64String(textBytes);
                     break;
                 case 1:
-                    result = reversibleCodec.Encode(text, Encoding.Default);
+                    result = reversibleCodec.EncodeString(text, Encoding.Default);
                     break;
                 case 2:
-                    result = altCodec.Encode(text, Encoding.Default);
+                    result = altCodec.EncodeString(text, Encoding.Default);
                     break;
             }
         }

@@ -234,7 +234,7 @@ Public NotInheritable Class QuotedPrintableCodec
     ''' <param name="str">エスケープシーケンス文字列（0文字を渡さないでください）</param>
     ''' <returns>バイト配列</returns>
     ''' <remarks></remarks>
-    Public Function Decode(ByVal str As String, ByRef isInvalidSB As Boolean) As Byte()
+    Public Function Decode(ByVal str As String, <System.Runtime.InteropServices.Out()> ByRef isInvalidSB As Boolean) As Byte()
 
         ' Reset first so the flag reflects only this call.
         isInvalidSB = False
