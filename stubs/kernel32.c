@@ -111,13 +111,13 @@ int GetPrivateProfileString(const char *section, const char *key, const char *de
         trim(def, def + strlen(def), &value, &value_end);
     }
     n = value_end - value;
-    if (size <= 0)
-        n = 0;
-    else if (n > (size_t)size - 1)
-        n = size - 1;
     if (size > 0) {
+        if (n > (size_t)size - 1)
+            n = size - 1;
         memcpy(buffer, value, n);
         buffer[n] = '\0';
+    } else {
+        n = 0;
     }
     free(text);
     free(path);
@@ -129,7 +129,7 @@ int WritePrivateProfileString(const char *section, const char *key, const char *
 {
     char *path = unix_path(file), *text = read_file(path);
     const char *section_end, *v, *ve, *line, *rest;
-    FILE *f = NULL;
+    FILE *f;
     line = find_key(text, section, key, &section_end, &v, &ve);
     value = value ? value : "";
     if (line) {
