@@ -152,6 +152,31 @@ public class MainFormTests
     }
 
     [Fact]
+    public void ExitClosesTheWindow()
+    {
+        form.Show();
+        Run(form, "CloseApp", EventArgs.Empty);
+        Assert.True(form.IsDisposed);
+    }
+
+    [Fact]
+    public void InstructionWithoutItsFileShowsOneMessage()
+    {
+        var shown = new List<string>();
+        Answer(dialog => { shown.Add(dialog.GetType().Name); dialog.Close(); });
+        Run(form, "ReadMeFile", EventArgs.Empty);
+        Assert.Equal(new[] { "MessageBoxForm" }, shown);
+    }
+
+    [Fact]
+    public void LibraryThatCannotBeOpenedLeavesTheWindowOpen()
+    {
+        form.Show();
+        Run(form, "BlibForFile", EventArgs.Empty);
+        Assert.True(form.Visible && !form.IsDisposed);
+    }
+
+    [Fact]
     public void EncodeReadsAFileAndWritesTheCodeToAFile()
     {
         string input = Path.GetTempFileName(), output = input + ".b64";

@@ -60,6 +60,13 @@ Public Class EncodingFormTests
                End Sub
     End Function
 
+    Private Shared Function NameAndClose(shown As List(Of String)) As Action(Of Form)
+        Return Sub(dialog)
+                   shown.Add(dialog.GetType().Name)
+                   dialog.Close()
+               End Sub
+    End Function
+
     <Theory>
     <InlineData(Base64, "SGVsbG8gV29ybGQ=")>
     <InlineData(Substitution, "1Td59TZmdGJg9TL=")>
@@ -123,6 +130,28 @@ Public Class EncodingFormTests
     End Sub
 
     <Fact>
+    Public Sub ExitClosesTheWindow()
+        form.Show()
+        Run(form, "__menuFileExit_Click", EventArgs.Empty)
+        Assert.True(form.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub InstructionWithoutItsFileShowsOneMessage()
+        Dim shown As New List(Of String)()
+        Answer(NameAndClose(shown))
+        Run(form, "__menuHelpReadme_Click", EventArgs.Empty)
+        Assert.Equal({"MessageBoxForm"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub LibraryThatCannotBeOpenedLeavesTheWindowOpen()
+        form.Show()
+        Run(form, "__menuHelpWebsite_Click", EventArgs.Empty)
+        Assert.True(form.Visible AndAlso Not form.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub DecodeReadsAFileAndWritesTheBytesToAFile()
         Dim input As String = Path.GetTempFileName(), output As String = input & ".bin"
         File.WriteAllText(input, "AAEC+g==")
@@ -134,10 +163,7 @@ Public Class EncodingFormTests
     <Fact>
     Public Sub UndecodableBase64GivesAnEmptyResultAndAMessage()
         Dim shown As New List(Of String)()
-        Answer(Sub(dialog)
-                   shown.Add(dialog.GetType().Name)
-                   dialog.Close()
-               End Sub)
+        Answer(NameAndClose(shown))
         Pane(TopPane).Text = "left as it was"
         Pane(BottomPane).Text = "not*base64"
         Decode(Base64, BottomPane, TopPane)
