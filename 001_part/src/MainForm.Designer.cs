@@ -67,10 +67,17 @@ public sealed class MainForm : System.Windows.Forms.Form
             return null;
         }
         BinaryReader reader = new BinaryReader(stream);
-        byte[] buffer = new byte[(int)stream.Length];
-        reader.Read(buffer, 0, (int)stream.Length);
-        stream.Close();
-        reader.Close();
+        byte[] buffer;
+        try
+        {
+            buffer = new byte[(int)stream.Length];
+            reader.Read(buffer, 0, (int)stream.Length);
+        }
+        finally
+        {
+            stream.Close();
+            reader.Close();
+        }
         GC.Collect();
         return buffer;
     }
@@ -116,6 +123,8 @@ public sealed class MainForm : System.Windows.Forms.Form
         }
         catch
         {
+            MessageBox.Show(StringLookup.Get(-1881082068), StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
+            return false;
         }
         finally
         {
@@ -281,7 +290,7 @@ public sealed class MainForm : System.Windows.Forms.Form
     {
         string text = string.Empty;
         byte[] data = null;
-        byte[] result = null;
+        byte[] result = new byte[0];
         Cursor.Current = Cursors.WaitCursor;
         switch (encModeComboBox.SelectedIndex)
         {

@@ -54,12 +54,15 @@ Public NotInheritable Class EncodingForm
         reader = New BinaryReader(stream)
         ' The whole file goes into one array, so its length must fit in an Integer. CInt throws
         ' OverflowException for a longer stream, and nothing here catches it.
-        fileData = New Byte(CInt(stream.Length) - 1) {}
+        Try
+            fileData = New Byte(CInt(stream.Length) - 1) {}
 
-        ' 读取文件数据
-        reader.Read(fileData, 0, CInt(stream.Length))
-        stream.Close()
-        reader.Close()
+            ' 读取文件数据
+            reader.Read(fileData, 0, CInt(stream.Length))
+        Finally
+            stream.Close()
+            reader.Close()
+        End Try
         GC.Collect()
 
         Return fileData
@@ -81,17 +84,17 @@ Public NotInheritable Class EncodingForm
         Dim stream As FileStream
 
         ' 打开文件
-        If File.Exists(fileName) Then
-            Try
+        Try
+            If File.Exists(fileName) Then
                 stream = New FileStream(fileName, FileMode.Create, FileAccess.Write)
-            Catch
-                Dim msg As String = StringResources.GetString(1867712895)
-                MessageBox.Show(msg, StringResources.GetString(1867711783), MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Return False
-            End Try
-        Else
-            stream = New FileStream(fileName, FileMode.CreateNew, FileAccess.Write)
-        End If
+            Else
+                stream = New FileStream(fileName, FileMode.CreateNew, FileAccess.Write)
+            End If
+        Catch
+            Dim msg As String = StringResources.GetString(1867712895)
+            MessageBox.Show(msg, StringResources.GetString(1867711783), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
+        End Try
 
         writer = New BinaryWriter(stream)
 
@@ -101,6 +104,8 @@ Public NotInheritable Class EncodingForm
                 writer.Write(dataStream)
             End If
         Catch
+            MessageBox.Show(StringResources.GetString(1867712895), StringResources.GetString(1867711783), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Return False
         Finally
             ' The Finally closes the stream whether or not the write succeeded.
             stream.Close()
@@ -284,7 +289,7 @@ Public NotInheritable Class EncodingForm
         Dim fileData As Byte()
         Dim sourceText As String = String.Empty
         fileData = Nothing
-        Dim targetBytes As Byte() = Nothing
+        Dim targetBytes As Byte() = New Byte(-1) {}
 
         Cursor.Current = Cursors.WaitCursor
 

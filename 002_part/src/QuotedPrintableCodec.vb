@@ -117,8 +117,8 @@ Public NotInheritable Class QuotedPrintableCodec
                 fromIndex += len
 
                 If fromIndex < totalLength Then
-                    ' The "\" marks continuation, and the next line follows directly with no CRLF.
-                    strResBuffer.Append("\")
+                    ' The "\" marks continuation, and CRLF starts the next line.
+                    strResBuffer.Append("\" & vbCrLf)
                 End If
 
             End While

@@ -13,7 +13,7 @@ Public Class QuotedPrintableCodecTests
     <InlineData(74, 74)>
     Public Sub LongOutputIsWrappedWithoutSplittingAnEscape(letters As Integer, firstLine As Integer)
         Dim bytes As Byte() = Enumerable.Repeat(CByte(97), letters).Concat({CByte(10)}).Concat(Enumerable.Repeat(CByte(98), 10)).ToArray()
-        Dim lines As String() = codec.Encode(bytes).Split("\"c)
+        Dim lines As String() = codec.Encode(bytes).Split({"\" & vbCrLf}, StringSplitOptions.None)
         Assert.Equal(firstLine, lines(0).Length)
         Assert.All(lines, Sub(line) Assert.True(line.Length <= 75))
         Assert.Equal(bytes, codec.Decode(String.Join("", lines)))

@@ -161,6 +161,14 @@ Public Class EncodingFormTests
     End Sub
 
     <Fact>
+    Public Sub ANewFileThatCannotBeCreatedGivesAMessage()
+        Dim shown As New List(Of String)()
+        Answer(FileName(Path.Combine(Path.GetTempFileName() & ".d", "new.txt")), NameAndClose(shown))
+        Encode(Base64, TopPane, AFile)
+        Assert.Equal({"MessageBoxForm"}, shown)
+    End Sub
+
+    <Fact>
     Public Sub UndecodableBase64GivesAnEmptyResultAndAMessage()
         Dim shown As New List(Of String)()
         Answer(NameAndClose(shown))
