@@ -22,23 +22,23 @@ public sealed class MainForm : System.Windows.Forms.Form
     private System.Windows.Forms.RichTextBox decRichTextBox;
     private System.Windows.Forms.Button decButton;
     private System.Windows.Forms.GroupBox setupGroupBox;
+    private System.Windows.Forms.ComboBox encAlgorithmComboBox;
     private System.Windows.Forms.ComboBox encSourceComboBox;
-    private System.Windows.Forms.ComboBox encTypeComboBox;
-    private System.Windows.Forms.ComboBox eccStypeComboBox;
+    private System.Windows.Forms.ComboBox encTargetComboBox;
     private System.Windows.Forms.Button encActionButton;
     private System.Windows.Forms.Label select1Label;
     private System.Windows.Forms.Label select2Label;
     private System.Windows.Forms.Label select4Label;
-    private System.Windows.Forms.GroupBox encSetupGroupBox;
-    private System.Windows.Forms.ComboBox encAbcTypesComboBox;
-    private System.Windows.Forms.ComboBox encModeComboBox;
-    private System.Windows.Forms.ComboBox encOutTypesComboBox;
-    private System.Windows.Forms.Button encActionButton2;
+    private System.Windows.Forms.GroupBox decSetupGroupBox;
+    private System.Windows.Forms.ComboBox decAlgorithmComboBox;
+    private System.Windows.Forms.ComboBox decSourceComboBox;
+    private System.Windows.Forms.ComboBox decTargetComboBox;
+    private System.Windows.Forms.Button decActionButton;
     private System.Windows.Forms.Label select11Label;
     private System.Windows.Forms.Label select21Label;
     private System.Windows.Forms.Label select41Label;
     private SubstitutionCodec reversibleCodec = new SubstitutionCodec();
-    private QuotedPrintableCodec altCodec = new QuotedPrintableCodec();
+    private QuotedPrintableCodec quotedPrintableCodec = new QuotedPrintableCodec();
 
     #endregion
 
@@ -142,12 +142,12 @@ public sealed class MainForm : System.Windows.Forms.Form
         formSettings.RestoreLocation(this);
         try
         {
-            encSourceComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082085), StringLookup.Get(-1881083801)));
-            encTypeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082647), StringLookup.Get(-1881083801)));
-            eccStypeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082633), StringLookup.Get(-1881083793)));
-            encAbcTypesComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082683), StringLookup.Get(-1881083801)));
-            encModeComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082669), StringLookup.Get(-1881083793)));
-            encOutTypesComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082719), StringLookup.Get(-1881083801)));
+            encAlgorithmComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082085), StringLookup.Get(-1881083801)));
+            encSourceComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082647), StringLookup.Get(-1881083801)));
+            encTargetComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082633), StringLookup.Get(-1881083793)));
+            decAlgorithmComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082683), StringLookup.Get(-1881083801)));
+            decSourceComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082669), StringLookup.Get(-1881083793)));
+            decTargetComboBox.SelectedIndex = int.Parse(ini.ReadSetting(this.Name, StringLookup.Get(-1881082719), StringLookup.Get(-1881083801)));
         }
         catch
         {
@@ -159,12 +159,12 @@ public sealed class MainForm : System.Windows.Forms.Form
         FormLayoutStore formSettings = new FormLayoutStore();
         IniFile ini = new IniFile();
         formSettings.SaveLocation(this);
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082085), encSourceComboBox.SelectedIndex.ToString());
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082647), encTypeComboBox.SelectedIndex.ToString());
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082633), eccStypeComboBox.SelectedIndex.ToString());
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082683), encAbcTypesComboBox.SelectedIndex.ToString());
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082669), encModeComboBox.SelectedIndex.ToString());
-        ini.WriteSetting(this.Name, StringLookup.Get(-1881082719), encOutTypesComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082085), encAlgorithmComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082647), encSourceComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082633), encTargetComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082683), decAlgorithmComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082669), decSourceComboBox.SelectedIndex.ToString());
+        ini.WriteSetting(this.Name, StringLookup.Get(-1881082719), decTargetComboBox.SelectedIndex.ToString());
     }
 
     private void CloseApp(object sender, EventArgs e)
@@ -184,7 +184,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         MessageBox.Show(message, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
     }
 
-    private void BlibForFile(object sender, EventArgs e)
+    private void OpenLibrary(object sender, EventArgs e)
     {
         try
         {
@@ -216,13 +216,13 @@ public sealed class MainForm : System.Windows.Forms.Form
         dialog.ShowDialog(this);
     }
 
-    private void EncBase64Function(object sender, EventArgs e)
+    private void EncodeFunction(object sender, EventArgs e)
     {
         string text = string.Empty;
         string result = string.Empty;
         byte[] data = null;
         Cursor.Current = Cursors.WaitCursor;
-        switch (encTypeComboBox.SelectedIndex)
+        switch (encSourceComboBox.SelectedIndex)
         {
             case 0:
                 text = encRichTextBox.Text;
@@ -241,7 +241,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         }
         if (data == null)
         {
-            switch (encSourceComboBox.SelectedIndex)
+            switch (encAlgorithmComboBox.SelectedIndex)
             {
                 case 0:
                     byte[] textBytes = Encoding.Default.GetBytes(text);
@@ -251,13 +251,13 @@ public sealed class MainForm : System.Windows.Forms.Form
                     result = reversibleCodec.EncodeString(text, Encoding.Default);
                     break;
                 case 2:
-                    result = altCodec.EncodeString(text, Encoding.Default);
+                    result = quotedPrintableCodec.EncodeString(text, Encoding.Default);
                     break;
             }
         }
         else
         {
-            switch (encSourceComboBox.SelectedIndex)
+            switch (encAlgorithmComboBox.SelectedIndex)
             {
                 case 0:
                     result = Convert.ToBase64String(data);
@@ -266,11 +266,11 @@ public sealed class MainForm : System.Windows.Forms.Form
                     result = reversibleCodec.Encode(data);
                     break;
                 case 2:
-                    result = altCodec.Encode(data);
+                    result = quotedPrintableCodec.Encode(data);
                     break;
             }
         }
-        switch (eccStypeComboBox.SelectedIndex)
+        switch (encTargetComboBox.SelectedIndex)
         {
             case 0:
                 encRichTextBox.Text = result;
@@ -286,13 +286,13 @@ public sealed class MainForm : System.Windows.Forms.Form
         Cursor.Current = Cursors.Default;
     }
 
-    private void DecBase64Function(object sender, EventArgs e)
+    private void DecodeFunction(object sender, EventArgs e)
     {
         string text = string.Empty;
         byte[] data = null;
         byte[] result = new byte[0];
         Cursor.Current = Cursors.WaitCursor;
-        switch (encModeComboBox.SelectedIndex)
+        switch (decSourceComboBox.SelectedIndex)
         {
             case 0:
                 text = encRichTextBox.Text;
@@ -314,7 +314,7 @@ public sealed class MainForm : System.Windows.Forms.Form
             bool invalid = false;
             if (data == null)
             {
-                switch (encAbcTypesComboBox.SelectedIndex)
+                switch (decAlgorithmComboBox.SelectedIndex)
                 {
                     case 0:
                         result = Convert.FromBase64String(text);
@@ -323,14 +323,14 @@ public sealed class MainForm : System.Windows.Forms.Form
                         result = reversibleCodec.Decode(text, out invalid);
                         break;
                     case 2:
-                        result = altCodec.Decode(text, out invalid);
+                        result = quotedPrintableCodec.Decode(text, out invalid);
                         break;
                 }
             }
             else
             {
                 string fileText = Encoding.Default.GetString(data);
-                switch (encAbcTypesComboBox.SelectedIndex)
+                switch (decAlgorithmComboBox.SelectedIndex)
                 {
                     case 0:
                         result = Convert.FromBase64String(fileText);
@@ -339,7 +339,7 @@ public sealed class MainForm : System.Windows.Forms.Form
                         result = reversibleCodec.Decode(fileText, out invalid);
                         break;
                     case 2:
-                        result = altCodec.Decode(fileText, out invalid);
+                        result = quotedPrintableCodec.Decode(fileText, out invalid);
                         break;
                 }
             }
@@ -355,7 +355,7 @@ public sealed class MainForm : System.Windows.Forms.Form
             string error = StringLookup.Get(-1881082507);
             MessageBox.Show(error, StringLookup.Get(-1881081897), MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
         }
-        switch (encOutTypesComboBox.SelectedIndex)
+        switch (decTargetComboBox.SelectedIndex)
         {
             case 0:
                 encRichTextBox.Text = Encoding.Default.GetString(result);
@@ -416,18 +416,18 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.decRichTextBox = new System.Windows.Forms.RichTextBox();
         this.decButton = new System.Windows.Forms.Button();
         this.setupGroupBox = new System.Windows.Forms.GroupBox();
+        this.encAlgorithmComboBox = new System.Windows.Forms.ComboBox();
         this.encSourceComboBox = new System.Windows.Forms.ComboBox();
-        this.encTypeComboBox = new System.Windows.Forms.ComboBox();
-        this.eccStypeComboBox = new System.Windows.Forms.ComboBox();
+        this.encTargetComboBox = new System.Windows.Forms.ComboBox();
         this.encActionButton = new System.Windows.Forms.Button();
         this.select1Label = new System.Windows.Forms.Label();
         this.select2Label = new System.Windows.Forms.Label();
         this.select4Label = new System.Windows.Forms.Label();
-        this.encSetupGroupBox = new System.Windows.Forms.GroupBox();
-        this.encAbcTypesComboBox = new System.Windows.Forms.ComboBox();
-        this.encModeComboBox = new System.Windows.Forms.ComboBox();
-        this.encOutTypesComboBox = new System.Windows.Forms.ComboBox();
-        this.encActionButton2 = new System.Windows.Forms.Button();
+        this.decSetupGroupBox = new System.Windows.Forms.GroupBox();
+        this.decAlgorithmComboBox = new System.Windows.Forms.ComboBox();
+        this.decSourceComboBox = new System.Windows.Forms.ComboBox();
+        this.decTargetComboBox = new System.Windows.Forms.ComboBox();
+        this.decActionButton = new System.Windows.Forms.Button();
         this.select11Label = new System.Windows.Forms.Label();
         this.select21Label = new System.Windows.Forms.Label();
         this.select41Label = new System.Windows.Forms.Label();
@@ -435,7 +435,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.encGroupBox.SuspendLayout();
         this.decGroupBox.SuspendLayout();
         this.setupGroupBox.SuspendLayout();
-        this.encSetupGroupBox.SuspendLayout();
+        this.decSetupGroupBox.SuspendLayout();
         this.SuspendLayout();
         // 
         // menu1
@@ -486,7 +486,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.pkt2_sub2.Name = "pkt2_sub2";
         this.pkt2_sub2.Size = new System.Drawing.Size(178, 22);
         this.pkt2_sub2.Text = "библиотека";
-        this.pkt2_sub2.Click += new System.EventHandler(this.BlibForFile);
+        this.pkt2_sub2.Click += new System.EventHandler(this.OpenLibrary);
         // 
         // pkt2_sub3
         // 
@@ -561,9 +561,9 @@ public sealed class MainForm : System.Windows.Forms.Form
         // 
         // setupGroupBox
         // 
+        this.setupGroupBox.Controls.Add(this.encAlgorithmComboBox);
         this.setupGroupBox.Controls.Add(this.encSourceComboBox);
-        this.setupGroupBox.Controls.Add(this.encTypeComboBox);
-        this.setupGroupBox.Controls.Add(this.eccStypeComboBox);
+        this.setupGroupBox.Controls.Add(this.encTargetComboBox);
         this.setupGroupBox.Controls.Add(this.encActionButton);
         this.setupGroupBox.Controls.Add(this.select1Label);
         this.setupGroupBox.Controls.Add(this.select2Label);
@@ -576,41 +576,41 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.setupGroupBox.TabStop = false;
         this.setupGroupBox.Text = "Шифровать";
         // 
+        // encAlgorithmComboBox
+        // 
+        this.encAlgorithmComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encAlgorithmComboBox.Items.AddRange(new object[] {
+        "буфера",
+        "вкладки",
+        "файла"});
+        this.encAlgorithmComboBox.Location = new System.Drawing.Point(65, 25);
+        this.encAlgorithmComboBox.Name = "encAlgorithmComboBox";
+        this.encAlgorithmComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encAlgorithmComboBox.TabIndex = 1;
+        // 
         // encSourceComboBox
         // 
         this.encSourceComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
         this.encSourceComboBox.Items.AddRange(new object[] {
-        "буфера",
-        "вкладки",
-        "файла"});
-        this.encSourceComboBox.Location = new System.Drawing.Point(65, 25);
+        "Буфера",
+        "Окна",
+        "Файла"});
+        this.encSourceComboBox.Location = new System.Drawing.Point(65, 52);
         this.encSourceComboBox.Name = "encSourceComboBox";
         this.encSourceComboBox.Size = new System.Drawing.Size(120, 20);
-        this.encSourceComboBox.TabIndex = 1;
+        this.encSourceComboBox.TabIndex = 3;
         // 
-        // encTypeComboBox
+        // encTargetComboBox
         // 
-        this.encTypeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-        this.encTypeComboBox.Items.AddRange(new object[] {
+        this.encTargetComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.encTargetComboBox.Items.AddRange(new object[] {
         "Буфера",
         "Окна",
         "Файла"});
-        this.encTypeComboBox.Location = new System.Drawing.Point(65, 52);
-        this.encTypeComboBox.Name = "encTypeComboBox";
-        this.encTypeComboBox.Size = new System.Drawing.Size(120, 20);
-        this.encTypeComboBox.TabIndex = 3;
-        // 
-        // eccStypeComboBox
-        // 
-        this.eccStypeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-        this.eccStypeComboBox.Items.AddRange(new object[] {
-        "Буфера",
-        "Окна",
-        "Файла"});
-        this.eccStypeComboBox.Location = new System.Drawing.Point(65, 79);
-        this.eccStypeComboBox.Name = "eccStypeComboBox";
-        this.eccStypeComboBox.Size = new System.Drawing.Size(120, 20);
-        this.eccStypeComboBox.TabIndex = 5;
+        this.encTargetComboBox.Location = new System.Drawing.Point(65, 79);
+        this.encTargetComboBox.Name = "encTargetComboBox";
+        this.encTargetComboBox.Size = new System.Drawing.Size(120, 20);
+        this.encTargetComboBox.TabIndex = 5;
         // 
         // encActionButton
         // 
@@ -620,7 +620,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.encActionButton.Size = new System.Drawing.Size(170, 50);
         this.encActionButton.TabIndex = 6;
         this.encActionButton.Text = "Шифровать";
-        this.encActionButton.Click += new System.EventHandler(this.EncBase64Function);
+        this.encActionButton.Click += new System.EventHandler(this.EncodeFunction);
         // 
         // select1Label
         // 
@@ -649,68 +649,68 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.select4Label.Text = "Целевое";
         this.select4Label.TextAlign = System.Drawing.ContentAlignment.MiddleCenter;
         // 
-        // encSetupGroupBox
+        // decSetupGroupBox
         // 
-        this.encSetupGroupBox.Controls.Add(this.encAbcTypesComboBox);
-        this.encSetupGroupBox.Controls.Add(this.encModeComboBox);
-        this.encSetupGroupBox.Controls.Add(this.encOutTypesComboBox);
-        this.encSetupGroupBox.Controls.Add(this.encActionButton2);
-        this.encSetupGroupBox.Controls.Add(this.select11Label);
-        this.encSetupGroupBox.Controls.Add(this.select21Label);
-        this.encSetupGroupBox.Controls.Add(this.select41Label);
-        this.encSetupGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
-        this.encSetupGroupBox.Location = new System.Drawing.Point(15, 289);
-        this.encSetupGroupBox.Name = "encSetupGroupBox";
-        this.encSetupGroupBox.Size = new System.Drawing.Size(200, 235);
-        this.encSetupGroupBox.TabIndex = 3;
-        this.encSetupGroupBox.TabStop = false;
-        this.encSetupGroupBox.Text = "Дешифровать";
+        this.decSetupGroupBox.Controls.Add(this.decAlgorithmComboBox);
+        this.decSetupGroupBox.Controls.Add(this.decSourceComboBox);
+        this.decSetupGroupBox.Controls.Add(this.decTargetComboBox);
+        this.decSetupGroupBox.Controls.Add(this.decActionButton);
+        this.decSetupGroupBox.Controls.Add(this.select11Label);
+        this.decSetupGroupBox.Controls.Add(this.select21Label);
+        this.decSetupGroupBox.Controls.Add(this.select41Label);
+        this.decSetupGroupBox.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.decSetupGroupBox.Location = new System.Drawing.Point(15, 289);
+        this.decSetupGroupBox.Name = "decSetupGroupBox";
+        this.decSetupGroupBox.Size = new System.Drawing.Size(200, 235);
+        this.decSetupGroupBox.TabIndex = 3;
+        this.decSetupGroupBox.TabStop = false;
+        this.decSetupGroupBox.Text = "Дешифровать";
         // 
-        // encAbcTypesComboBox
+        // decAlgorithmComboBox
         // 
-        this.encAbcTypesComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-        this.encAbcTypesComboBox.Items.AddRange(new object[] {
+        this.decAlgorithmComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.decAlgorithmComboBox.Items.AddRange(new object[] {
         "буфера",
         "вкладки",
         "файла"});
-        this.encAbcTypesComboBox.Location = new System.Drawing.Point(65, 25);
-        this.encAbcTypesComboBox.Name = "encAbcTypesComboBox";
-        this.encAbcTypesComboBox.Size = new System.Drawing.Size(120, 20);
-        this.encAbcTypesComboBox.TabIndex = 1;
+        this.decAlgorithmComboBox.Location = new System.Drawing.Point(65, 25);
+        this.decAlgorithmComboBox.Name = "decAlgorithmComboBox";
+        this.decAlgorithmComboBox.Size = new System.Drawing.Size(120, 20);
+        this.decAlgorithmComboBox.TabIndex = 1;
         // 
-        // encModeComboBox
+        // decSourceComboBox
         // 
-        this.encModeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-        this.encModeComboBox.Items.AddRange(new object[] {
+        this.decSourceComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.decSourceComboBox.Items.AddRange(new object[] {
         "Буфера",
         "Окна",
         "Файла"});
-        this.encModeComboBox.Location = new System.Drawing.Point(65, 52);
-        this.encModeComboBox.Name = "encModeComboBox";
-        this.encModeComboBox.Size = new System.Drawing.Size(120, 20);
-        this.encModeComboBox.TabIndex = 3;
+        this.decSourceComboBox.Location = new System.Drawing.Point(65, 52);
+        this.decSourceComboBox.Name = "decSourceComboBox";
+        this.decSourceComboBox.Size = new System.Drawing.Size(120, 20);
+        this.decSourceComboBox.TabIndex = 3;
         // 
-        // encOutTypesComboBox
+        // decTargetComboBox
         // 
-        this.encOutTypesComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
-        this.encOutTypesComboBox.Items.AddRange(new object[] {
+        this.decTargetComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+        this.decTargetComboBox.Items.AddRange(new object[] {
         "Буфера",
         "Окна",
         "Файла"});
-        this.encOutTypesComboBox.Location = new System.Drawing.Point(65, 79);
-        this.encOutTypesComboBox.Name = "encOutTypesComboBox";
-        this.encOutTypesComboBox.Size = new System.Drawing.Size(120, 20);
-        this.encOutTypesComboBox.TabIndex = 5;
+        this.decTargetComboBox.Location = new System.Drawing.Point(65, 79);
+        this.decTargetComboBox.Name = "decTargetComboBox";
+        this.decTargetComboBox.Size = new System.Drawing.Size(120, 20);
+        this.decTargetComboBox.TabIndex = 5;
         // 
-        // encActionButton2
+        // decActionButton
         // 
-        this.encActionButton2.FlatStyle = System.Windows.Forms.FlatStyle.System;
-        this.encActionButton2.Location = new System.Drawing.Point(15, 140);
-        this.encActionButton2.Name = "encActionButton2";
-        this.encActionButton2.Size = new System.Drawing.Size(170, 50);
-        this.encActionButton2.TabIndex = 6;
-        this.encActionButton2.Text = "Дешифровать";
-        this.encActionButton2.Click += new System.EventHandler(this.DecBase64Function);
+        this.decActionButton.FlatStyle = System.Windows.Forms.FlatStyle.System;
+        this.decActionButton.Location = new System.Drawing.Point(15, 140);
+        this.decActionButton.Name = "decActionButton";
+        this.decActionButton.Size = new System.Drawing.Size(170, 50);
+        this.decActionButton.TabIndex = 6;
+        this.decActionButton.Text = "Дешифровать";
+        this.decActionButton.Click += new System.EventHandler(this.DecodeFunction);
         // 
         // select11Label
         // 
@@ -746,7 +746,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.Controls.Add(this.decGroupBox);
         this.Controls.Add(this.encGroupBox);
         this.Controls.Add(this.setupGroupBox);
-        this.Controls.Add(this.encSetupGroupBox);
+        this.Controls.Add(this.decSetupGroupBox);
         this.Controls.Add(this.menu1);
         this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedSingle;
         this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
@@ -762,7 +762,7 @@ public sealed class MainForm : System.Windows.Forms.Form
         this.encGroupBox.ResumeLayout(false);
         this.decGroupBox.ResumeLayout(false);
         this.setupGroupBox.ResumeLayout(false);
-        this.encSetupGroupBox.ResumeLayout(false);
+        this.decSetupGroupBox.ResumeLayout(false);
         this.ResumeLayout(false);
         this.PerformLayout();
 

@@ -33,18 +33,18 @@ public class MainFormTests
         return Get<RichTextBox>(form, pane == FirstPane ? "encRichTextBox" : "decRichTextBox");
     }
 
-    static readonly string[] Choices = { "encSourceComboBox", "encTypeComboBox", "eccStypeComboBox", "encAbcTypesComboBox", "encModeComboBox", "encOutTypesComboBox" };
+    static readonly string[] Choices = { "encAlgorithmComboBox", "encSourceComboBox", "encTargetComboBox", "decAlgorithmComboBox", "decSourceComboBox", "decTargetComboBox" };
 
     void Encode(int algorithm, int source, int target)
     {
         Choose(form, 0, algorithm, source, target);
-        Run(form, "EncBase64Function", EventArgs.Empty);
+        Run(form, "EncodeFunction", EventArgs.Empty);
     }
 
     void Decode(int algorithm, int source, int target)
     {
         Choose(form, 3, algorithm, source, target);
-        Run(form, "DecBase64Function", EventArgs.Empty);
+        Run(form, "DecodeFunction", EventArgs.Empty);
     }
 
     static void Choose(MainForm form, int first, params int[] indexes)
@@ -172,7 +172,7 @@ public class MainFormTests
     public void LibraryThatCannotBeOpenedLeavesTheWindowOpen()
     {
         form.Show();
-        Run(form, "BlibForFile", EventArgs.Empty);
+        Run(form, "OpenLibrary", EventArgs.Empty);
         Assert.True(form.Visible && !form.IsDisposed);
     }
 
