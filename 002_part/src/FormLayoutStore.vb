@@ -97,15 +97,15 @@ Public NotInheritable Class FormLayoutStore
     Public Sub RestoreSize(ByVal form As System.Windows.Forms.Form)
 
         Dim strWidth As String
-        Dim strHeigh As String
+        Dim strHeight As String
 
         strWidth = m_iniFile.ReadValue(form.Name, "Width", form.Width.ToString())
-        strHeigh = m_iniFile.ReadValue(form.Name, "Height", form.Height.ToString())
+        strHeight = m_iniFile.ReadValue(form.Name, "Height", form.Height.ToString())
 
         ' As with location, a failed Height parse leaves the new Width in place.
         Try
             form.Width = Integer.Parse(strWidth)
-            form.Height = Integer.Parse(strHeigh)
+            form.Height = Integer.Parse(strHeight)
         Catch
         End Try
 
