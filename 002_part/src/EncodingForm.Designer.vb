@@ -17,12 +17,12 @@ Partial Public NotInheritable Class EncodingForm
     Private WithEvents menuHelpWebsite As ToolStripMenuItem
 
     Private WithEvents menuHelpAbout As ToolStripMenuItem
-    Private panelText1 As GroupBox
-    Private textSource1 As RichTextBox
-
-    Private WithEvents buttonClear2 As Button
     Private panelText2 As GroupBox
     Private textSource2 As RichTextBox
+
+    Private WithEvents buttonClear2 As Button
+    Private panelText1 As GroupBox
+    Private textSource1 As RichTextBox
 
     Private WithEvents buttonClear1 As Button
     Private groupEncode As GroupBox
@@ -74,13 +74,13 @@ Partial Public NotInheritable Class EncodingForm
         menuHelpReadme = New ToolStripMenuItem()
         menuHelpWebsite = New ToolStripMenuItem()
         menuHelpAbout = New ToolStripMenuItem()
-        ' panelText1
-        panelText1 = New GroupBox()
-        textSource1 = New RichTextBox()
-        buttonClear2 = New Button()
         ' panelText2
         panelText2 = New GroupBox()
         textSource2 = New RichTextBox()
+        buttonClear2 = New Button()
+        ' panelText1
+        panelText1 = New GroupBox()
+        textSource1 = New RichTextBox()
         buttonClear1 = New Button()
         ' groupEncode
         groupEncode = New GroupBox()
@@ -108,8 +108,8 @@ Partial Public NotInheritable Class EncodingForm
         labelSourceEncodeDeco = New Label()
         labelResultEncodeDeco = New Label()
         menuMain.SuspendLayout()
-        panelText1.SuspendLayout()
         panelText2.SuspendLayout()
+        panelText1.SuspendLayout()
         groupEncode.SuspendLayout()
         groupDecode.SuspendLayout()
         SuspendLayout()
@@ -163,29 +163,29 @@ Partial Public NotInheritable Class EncodingForm
 
         '*********************************
 
-        ' panelText1
-        panelText1.Controls.Add(textSource1)
-        panelText1.Controls.Add(buttonClear2)
-        panelText1.FlatStyle = FlatStyle.System
-        panelText1.Location = New Point(230, 289)
+        ' panelText2
+        panelText2.Controls.Add(textSource2)
+        panelText2.Controls.Add(buttonClear2)
+        panelText2.FlatStyle = FlatStyle.System
+        panelText2.Location = New Point(230, 289)
 
-        panelText1.Name = StringResources.GetString(1867712142)
-        panelText1.Size = New Size(500, 235)
+        panelText2.Name = StringResources.GetString(1867712142)
+        panelText2.Size = New Size(500, 235)
 
-        panelText1.TabIndex = 4
-        panelText1.TabStop = False
-        panelText1.Text = StringResources.GetString(1867712185)
+        panelText2.TabIndex = 4
+        panelText2.TabStop = False
+        panelText2.Text = StringResources.GetString(1867712185)
 
-        ' textSource1
-        textSource1.AcceptsTab = True
-        textSource1.DetectUrls = False
-        textSource1.Location = New Point(15, 25)
+        ' textSource2
+        textSource2.AcceptsTab = True
+        textSource2.DetectUrls = False
+        textSource2.Location = New Point(15, 25)
 
-        textSource1.Name = StringResources.GetString(1867712170)
-        textSource1.Size = New Size(470, 165)
+        textSource2.Name = StringResources.GetString(1867712170)
+        textSource2.Size = New Size(470, 165)
 
-        textSource1.TabIndex = 0
-        textSource1.Text = String.Empty
+        textSource2.TabIndex = 0
+        textSource2.Text = String.Empty
 
         ' buttonClear2
         buttonClear2.FlatStyle = FlatStyle.System
@@ -197,29 +197,29 @@ Partial Public NotInheritable Class EncodingForm
         buttonClear2.TabIndex = 1
         buttonClear2.Text = StringResources.GetString(1867712192)
 
-        ' panelText2
-        panelText2.Controls.Add(textSource2)
-        panelText2.Controls.Add(buttonClear1)
-        panelText2.FlatStyle = FlatStyle.System
-        panelText2.Location = New Point(230, 35)
+        ' panelText1
+        panelText1.Controls.Add(textSource1)
+        panelText1.Controls.Add(buttonClear1)
+        panelText1.FlatStyle = FlatStyle.System
+        panelText1.Location = New Point(230, 35)
 
-        panelText2.Name = StringResources.GetString(1867712247)
-        panelText2.Size = New Size(500, 235)
+        panelText1.Name = StringResources.GetString(1867712247)
+        panelText1.Size = New Size(500, 235)
 
-        panelText2.TabIndex = 2
-        panelText2.TabStop = False
-        panelText2.Text = StringResources.GetString(1867712230)
+        panelText1.TabIndex = 2
+        panelText1.TabStop = False
+        panelText1.Text = StringResources.GetString(1867712230)
 
-        ' textSource2
-        textSource2.AcceptsTab = True
-        textSource2.DetectUrls = False
-        textSource2.Location = New Point(15, 25)
+        ' textSource1
+        textSource1.AcceptsTab = True
+        textSource1.DetectUrls = False
+        textSource1.Location = New Point(15, 25)
 
-        textSource2.Name = StringResources.GetString(1867712275)
-        textSource2.Size = New Size(470, 165)
+        textSource1.Name = StringResources.GetString(1867712275)
+        textSource1.Size = New Size(470, 165)
 
-        textSource2.TabIndex = 0
-        textSource2.Text = String.Empty
+        textSource1.TabIndex = 0
+        textSource1.Text = String.Empty
 
         ' buttonClear1
         buttonClear1.FlatStyle = FlatStyle.System
@@ -426,8 +426,8 @@ Partial Public NotInheritable Class EncodingForm
         AutoScaleMode = AutoScaleMode.None
         ClientSize = New Size(744, 538)
 
-        Controls.Add(Me.panelText1)
         Controls.Add(Me.panelText2)
+        Controls.Add(Me.panelText1)
         Controls.Add(Me.groupEncode)
         Controls.Add(Me.groupDecode)
         Controls.Add(Me.menuMain)
@@ -441,8 +441,8 @@ Partial Public NotInheritable Class EncodingForm
         Text = StringResources.GetString(1867710489)
         menuMain.ResumeLayout(False)
         menuMain.PerformLayout()
-        Me.panelText1.ResumeLayout(False)
         Me.panelText2.ResumeLayout(False)
+        Me.panelText1.ResumeLayout(False)
         Me.groupEncode.ResumeLayout(False)
         Me.groupDecode.ResumeLayout(False)
         ResumeLayout(False)

@@ -27,7 +27,7 @@ Public NotInheritable Class EncodingForm
 
 #Region "私有函数"
 #Region "函数操作"
-    Private Function __LoadFile1() As Byte()
+    Private Function __LoadFile() As Byte()
         Dim reader As BinaryReader
         Dim fileName As String = FileDialogHelper.ShowOpenFileDialog(StringResources.GetString(1867712830), String.Empty, String.Empty, String.Empty)
         ' Repaints the area under the closed dialog before the read blocks the UI thread.
@@ -68,7 +68,7 @@ Public NotInheritable Class EncodingForm
         Return fileData
     End Function
 
-    Private Function __SaveFile1(dataStream As Byte()) As Boolean
+    Private Function __SaveFile(dataStream As Byte()) As Boolean
         If dataStream Is Nothing Then
             Return False
         End If
@@ -118,9 +118,9 @@ Public NotInheritable Class EncodingForm
 #End Region
 
 #Region "菜单事件"
-    Private Sub __Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub __EncodingForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim config As FormLayoutStore = New FormLayoutStore()
-        Dim registry As IniFile = New IniFile()
+        Dim ini As IniFile = New IniFile()
 
         config.RestoreLocation(Me)
 
@@ -128,31 +128,31 @@ Public NotInheritable Class EncodingForm
         ' one. Either way the remaining combos keep their designer defaults.
         Try
             '恢复窗体属性
-            comboInputEncode.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712908), StringResources.GetString(1867711127)))
-            comboSourceEncode.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712898), StringResources.GetString(1867711127)))
-            comboResultEncode.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712944), StringResources.GetString(1867711119)))
+            comboInputEncode.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712908), StringResources.GetString(1867711127)))
+            comboSourceEncode.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712898), StringResources.GetString(1867711127)))
+            comboResultEncode.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712944), StringResources.GetString(1867711119)))
 
-            comboInputEncodeDeco.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712934), StringResources.GetString(1867711127)))
-            comboSourceEncodeDeco.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712980), StringResources.GetString(1867711119)))
-            comboResultEncodeDeco.SelectedIndex = Integer.Parse(registry.ReadValue(Name, StringResources.GetString(1867712970), StringResources.GetString(1867711127)))
+            comboInputEncodeDeco.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712934), StringResources.GetString(1867711127)))
+            comboSourceEncodeDeco.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712980), StringResources.GetString(1867711119)))
+            comboResultEncodeDeco.SelectedIndex = Integer.Parse(ini.ReadValue(Name, StringResources.GetString(1867712970), StringResources.GetString(1867711127)))
         Catch
         End Try
     End Sub
 
-    Private Sub __Form1_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub __EncodingForm_Closing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Dim config As FormLayoutStore = New FormLayoutStore()
-        Dim registry As IniFile = New IniFile()
+        Dim ini As IniFile = New IniFile()
 
         config.SaveLocation(Me)
 
         '保存窗体属性
-        registry.WriteValue(Name, StringResources.GetString(1867712908), comboInputEncode.SelectedIndex.ToString())
-        registry.WriteValue(Name, StringResources.GetString(1867712898), comboSourceEncode.SelectedIndex.ToString())
-        registry.WriteValue(Name, StringResources.GetString(1867712944), comboResultEncode.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712908), comboInputEncode.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712898), comboSourceEncode.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712944), comboResultEncode.SelectedIndex.ToString())
 
-        registry.WriteValue(Name, StringResources.GetString(1867712934), comboInputEncodeDeco.SelectedIndex.ToString())
-        registry.WriteValue(Name, StringResources.GetString(1867712980), comboSourceEncodeDeco.SelectedIndex.ToString())
-        registry.WriteValue(Name, StringResources.GetString(1867712970), comboResultEncodeDeco.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712934), comboInputEncodeDeco.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712980), comboSourceEncodeDeco.SelectedIndex.ToString())
+        ini.WriteValue(Name, StringResources.GetString(1867712970), comboResultEncodeDeco.SelectedIndex.ToString())
     End Sub
 
     Private Sub __menuFileExit_Click(sender As Object, e As EventArgs) Handles menuFileExit.Click
@@ -209,17 +209,17 @@ Public NotInheritable Class EncodingForm
         Cursor.Current = Cursors.WaitCursor
 
         ' The item order follows comboSourceEncode's list. Item 0 shares its caption with
-        ' panelText2, which holds textSource2, so index 0 maps to textSource2 and index 1 to
-        ' textSource1.
+        ' panelText1, which holds textSource1, so index 0 maps to textSource1 and index 1 to
+        ' textSource2.
         Select Case comboSourceEncode.SelectedIndex
             Case 0        '文本编辑1
-                sourceText = textSource2.Text
-                Exit Select
-            Case 1        '文本编辑2
                 sourceText = textSource1.Text
                 Exit Select
+            Case 1        '文本编辑2
+                sourceText = textSource2.Text
+                Exit Select
             Case 2         '文件
-                fileData = __LoadFile1()
+                fileData = __LoadFile()
                 If fileData Is Nothing Then
                     ' The cursor is reset before the early return, or the wait cursor would stay
                     ' after a cancelled open.
@@ -265,11 +265,11 @@ Public NotInheritable Class EncodingForm
         Select Case comboResultEncode.SelectedIndex
             Case 0
                 '文本编辑1
-                textSource2.Text = targetText
+                textSource1.Text = targetText
                 Exit Select
             Case 1
                 '文本编辑2
-                textSource1.Text = targetText
+                textSource2.Text = targetText
                 Exit Select
             Case 2
                 '文件
@@ -278,7 +278,7 @@ Public NotInheritable Class EncodingForm
                 ' The encoded text is written as Encoding.Default bytes. Base64 output is plain
                 ' ASCII, so it is unchanged by this step.
                 resultBytes = Encoding.Default.GetBytes(targetText)
-                __SaveFile1(resultBytes)
+                __SaveFile(resultBytes)
                 Exit Select
         End Select
 
@@ -296,15 +296,15 @@ Public NotInheritable Class EncodingForm
         Select Case comboSourceEncodeDeco.SelectedIndex
             Case 0
                 '文本编辑1
-                sourceText = textSource2.Text
+                sourceText = textSource1.Text
                 Exit Select
             Case 1
                 '文本编辑2
-                sourceText = textSource1.Text
+                sourceText = textSource2.Text
                 Exit Select
             Case 2
                 '文件
-                fileData = __LoadFile1()
+                fileData = __LoadFile()
                 If fileData Is Nothing Then
                     Cursor.Current = Cursors.Default
                     Return
@@ -355,7 +355,7 @@ Public NotInheritable Class EncodingForm
             End If
         Catch
             ' New Byte(-1) {} is a zero-length array. It keeps targetBytes non-null for GetString
-            ' and __SaveFile1, so a failed decode clears the target pane or writes an empty file.
+            ' and __SaveFile, so a failed decode clears the target pane or writes an empty file.
             targetBytes = New Byte(-1) {}
 
             Dim msg As String = StringResources.GetString(1867713334)
@@ -365,32 +365,32 @@ Public NotInheritable Class EncodingForm
         Select Case comboResultEncodeDeco.SelectedIndex
             Case 0
                 '文本编辑1
-                textSource2.Text = Encoding.Default.GetString(targetBytes)
+                textSource1.Text = Encoding.Default.GetString(targetBytes)
                 Exit Select
             Case 1
                 '文本编辑2
-                textSource1.Text = Encoding.Default.GetString(targetBytes)
+                textSource2.Text = Encoding.Default.GetString(targetBytes)
                 Exit Select
             Case 2
                 '文件
-                __SaveFile1(targetBytes)
+                __SaveFile(targetBytes)
                 Exit Select
         End Select
         Cursor.Current = Cursors.Default
     End Sub
 
     ''' <summary>
-    ''' buttonClear1 sits in panelText2, so it clears textSource2, the pane beside it.
+    ''' buttonClear1 sits in panelText1, so it clears textSource1, the pane beside it.
     ''' </summary>
     Private Sub buttonClear1_Click(sender As Object, e As EventArgs) Handles buttonClear1.Click
-        textSource2.Clear()
+        textSource1.Clear()
     End Sub
 
     ''' <summary>
-    ''' buttonClear2 sits in panelText1 and clears textSource1.
+    ''' buttonClear2 sits in panelText2 and clears textSource2.
     ''' </summary>
     Private Sub buttonClear2_Click(sender As Object, e As EventArgs) Handles buttonClear2.Click
-        textSource1.Clear()
+        textSource2.Clear()
     End Sub
 #End Region
 #End Region

@@ -24,7 +24,7 @@ Public Class EncodingFormTests
     End Sub
 
     Private Function Pane(index As Integer) As RichTextBox
-        Return Field(Of RichTextBox)(form, If(index = TopPane, "textSource2", "textSource1"))
+        Return Field(Of RichTextBox)(form, If(index = TopPane, "textSource1", "textSource2"))
     End Function
 
     Private Sub Encode(algorithm As Integer, source As Integer, target As Integer)
@@ -103,10 +103,10 @@ Public Class EncodingFormTests
         Choose(form, 0, chosen)
         form.Left = 123
         form.Top = 45
-        Run(form, "__Form1_Closing", New FormClosingEventArgs(CloseReason.UserClosing, False))
+        Run(form, "__EncodingForm_Closing", New FormClosingEventArgs(CloseReason.UserClosing, False))
 
         Dim nextForm As New EncodingForm()
-        Run(nextForm, "__Form1_Load", EventArgs.Empty)
+        Run(nextForm, "__EncodingForm_Load", EventArgs.Empty)
 
         Assert.Equal(chosen, Choices.Select(Function(c) Field(Of ComboBox)(nextForm, c).SelectedIndex))
         Assert.Equal({123, 45}, {nextForm.Left, nextForm.Top})
